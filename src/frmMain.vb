@@ -175,7 +175,7 @@ Public Class frmMain
         ' Replace is case-sensitive, so "map.osm" becomes "map.dxf" but "MAP.OSM" stays unchanged.
         ' This is the only place the read-only DXF name is set.
         txtDXFFilename.Text = ofdFile.FileName.Replace(".osm", ".dxf").Replace(".xml", ".dxf")
-        cmdProcess.PerformClick()
+        cmdProcess_Click(cmdProcess, EventArgs.Empty)
 
     End Sub
     
