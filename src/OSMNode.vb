@@ -27,9 +27,9 @@ Public Class OSMNode
         Me.Visible = GetAttributeValue(Node, "visible", False)
         Me.Version = GetAttributeValue(Node, "version", 0)
         Me.Changeset = GetAttributeValue(Node, "changeset", 0)
-        ' A node without lat or lon lands at 0.
-        Me.Lat = GetAttributeValue(Node, "lat", 0)
-        Me.Lon = GetAttributeValue(Node, "lon", 0)
+        ' A node without lat or lon lands at 0. XmlConvert reads the decimal point whatever the culture.
+        Me.Lat = XmlConvert.ToDouble(GetAttributeValue(Node, "lat", 0))
+        Me.Lon = XmlConvert.ToDouble(GetAttributeValue(Node, "lon", 0))
         Dim TagNodes As XmlNodeList = Node.SelectNodes("tag")
         For Each TagNode As XmlNode In TagNodes
             Dim Tag As New OSMTag(TagNode)

@@ -11,7 +11,7 @@ Public Class OSMWay
     Public Visible As Boolean
     Public Version As Integer
     Public Changeset As Integer
-    Public Nodes As New Dictionary(Of Long, OSMNode)
+    Public Nodes As New List(Of KeyValuePair(Of Long, OSMNode))
     Public Tags As New Dictionary(Of String, OSMTag)
     Public Sub New(ByRef Way As XmlNode, ByRef MainNodeList As Dictionary(Of Long, OSMNode))
         Me.ID = GetAttributeValue(Way, "id", 0)
@@ -29,8 +29,8 @@ Public Class OSMWay
                 ' References to nodes not yet in MainNodeList are dropped, so nodes must be loaded
                 ' before ways.
                 If MainNodeList.ContainsKey(ID) Then
-                    ' A repeated reference, such as the closing node of a loop, is kept once.
-                    If Not Me.Nodes.ContainsKey(ID) Then Me.Nodes.Add(ID, MainNodeList(ID))
+                    ' A repeated reference, such as the closing node of a loop, is kept in its place.
+                    Me.Nodes.Add(New KeyValuePair(Of Long, OSMNode)(ID, MainNodeList(ID)))
                 End If
             End If
         Next

@@ -16,6 +16,8 @@ Public Class frmMain
 
         If File.Exists(txtFilename.Text) Then
 
+            txtDXFFilename.Text = Path.ChangeExtension(txtFilename.Text, ".dxf")
+
             ' Cleanup.
             colNodes.Clear()
             colWays.Clear()
@@ -172,9 +174,8 @@ Public Class frmMain
     Private Sub ofdFile_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles ofdFile.FileOk
 
         txtFilename.Text = ofdFile.FileName
-        ' Replace is case-sensitive, so "map.osm" becomes "map.dxf" but "MAP.OSM" stays unchanged.
-        ' This is the only place the read-only DXF name is set.
-        txtDXFFilename.Text = ofdFile.FileName.Replace(".osm", ".dxf").Replace(".xml", ".dxf")
+        ' Whatever the extension, "map.osm" and "MAP.OSM" both give a DXF name ending in ".dxf".
+        txtDXFFilename.Text = Path.ChangeExtension(ofdFile.FileName, ".dxf")
         cmdProcess_Click(cmdProcess, EventArgs.Empty)
 
     End Sub

@@ -19,10 +19,10 @@ Public Class FormTests
         "<way id=""11""><nd ref=""2""/><nd ref=""3""/><tag k=""highway"" v=""residential""/><tag k=""maxspeed"" v=""30""/></way>" &
         "</osm>"
 
-    Private Shared Function WriteOsm() As String
+    Private Shared Function WriteOsm(Optional Name As String = "map.osm") As String
         Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(Folder)
-        Dim FileName As String = Path.Combine(Folder, "map.osm")
+        Dim FileName As String = Path.Combine(Folder, Name)
         File.WriteAllText(FileName, Osm)
         Return FileName
     End Function
@@ -41,8 +41,11 @@ Public Class FormTests
                 Next
             End Sub
         Ticker.Start()
-        Run()
-        Ticker.Stop()
+        Try
+            Run()
+        Finally
+            Ticker.Stop()
+        End Try
     End Sub
 
     ' Closes the message box that Click opens and returns its text.
@@ -57,11 +60,11 @@ Public Class FormTests
         Return Text
     End Function
 
+    ' Shows the form with the OSM file's name typed in, as without the file dialog.
     Private Shared Function ShownForm(OsmFile As String) As frmMain
         Dim frm As New frmMain
         frm.Show()
         frm.txtFilename.Text = OsmFile
-        frm.txtDXFFilename.Text = OsmFile.Replace(".osm", ".dxf")
         Return frm
     End Function
 
@@ -88,7 +91,8 @@ Public Class FormTests
 
     <Fact>
     Public Sub PickFileFillsNamesAndListsTypes()
-        Dim OsmFile As String = WriteOsm()
+        ' An upper-case extension, which the DXF name must not keep.
+        Dim OsmFile As String = WriteOsm("MAP.OSM")
         Using frm As New frmMain
             frm.Show()
             ' Mono's file dialog is a form: its file-name box is the first empty ComboBox.
@@ -100,7 +104,7 @@ Public Class FormTests
                              Return True
                          End Function)
             Assert.Equal(OsmFile, frm.txtFilename.Text)
-            Assert.Equal(Path.Combine(Path.GetDirectoryName(OsmFile), "map.dxf"), frm.txtDXFFilename.Text)
+            Assert.Equal(Path.Combine(Path.GetDirectoryName(OsmFile), "MAP.dxf"), frm.txtDXFFilename.Text)
             Assert.Equal(4, frm.listTypes.Items.Count)
         End Using
     End Sub
@@ -111,6 +115,7 @@ Public Class FormTests
             frm.cmdProcess.PerformClick()
             Assert.Equal(New String() {"amenity-pub", "building-yes", "highway-bus_stop", "highway-residential"},
                          frm.listTypes.Items.Cast(Of String)().ToArray())
+            Assert.Equal(Path.ChangeExtension(frm.txtFilename.Text, ".dxf"), frm.txtDXFFilename.Text)
 
             frm.txtFilename.Text = Path.Combine(Path.GetTempPath(), "missing.osm")
             Dim Message As String = CloseMessage(Sub() frm.cmdProcess.PerformClick())
@@ -121,28 +126,36 @@ Public Class FormTests
 
     <Fact>
     Public Sub ExtractWritesPointsAndPolylinesOnTheirLayers()
-        Using frm As frmMain = ShownForm(WriteOsm())
-            SelectTypes(frm, "building-yes", "highway-residential")
-            Dim Message As String = CloseMessage(Sub() frm.cmdExtract.PerformClick())
-            Assert.Equal("Saved file " & frm.txtDXFFilename.Text & " with 3 objects.", Message)
+        ' Where the decimal separator is a comma, the file's coordinates must read the same.
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using frm As frmMain = ShownForm(WriteOsm())
+                SelectTypes(frm, "building-yes", "highway-residential")
+                Dim Message As String = CloseMessage(Sub() frm.cmdExtract.PerformClick())
+                Assert.Equal("Saved file " & frm.txtDXFFilename.Text & " with 3 objects.", Message)
 
-            ' The DXF file is pairs of lines: a group code, then its value.
-            Dim Lines() As String = File.ReadAllLines(frm.txtDXFFilename.Text).Select(Function(l) l.Trim()).ToArray()
-            Dim Pairs = Enumerable.Range(0, Lines.Length \ 2).Select(Function(i) Tuple.Create(Lines(2 * i), Lines(2 * i + 1))).ToList()
-            Dim Layers = Pairs.Where(Function(p) p.Item1 = "2").Select(Function(p) p.Item2).ToList()
-            Assert.Contains("building-yes", Layers)
-            Assert.Contains("highway-residential", Layers)
-            Dim Entities = Pairs.Where(Function(p) p.Item1 = "0").Select(Function(p) p.Item2).ToList()
-            Assert.Single(Entities.Where(Function(e) e = "POINT"))
-            Assert.Equal(2, Entities.Where(Function(e) e = "POLYLINE").Count())
-            Assert.Equal(3 + 2, Entities.Where(Function(e) e = "VERTEX").Count())
+                ' The DXF file is pairs of lines: a group code, then its value.
+                Dim Lines() As String = File.ReadAllLines(frm.txtDXFFilename.Text).Select(Function(l) l.Trim()).ToArray()
+                Dim Pairs = Enumerable.Range(0, Lines.Length \ 2).Select(Function(i) Tuple.Create(Lines(2 * i), Lines(2 * i + 1))).ToList()
+                Dim Layers = Pairs.Where(Function(p) p.Item1 = "2").Select(Function(p) p.Item2).ToList()
+                Assert.Contains("building-yes", Layers)
+                Assert.Contains("highway-residential", Layers)
+                Dim Entities = Pairs.Where(Function(p) p.Item1 = "0").Select(Function(p) p.Item2).ToList()
+                Assert.Single(Entities.Where(Function(e) e = "POINT"))
+                Assert.Equal(2, Entities.Where(Function(e) e = "POLYLINE").Count())
+                ' Way 10's closing node is its fourth vertex.
+                Assert.Equal(4 + 2, Entities.Where(Function(e) e = "VERTEX").Count())
 
-            ' Node 1, longitude -0.12 and latitude 51.5, lies in UTM zone 30N.
-            Dim Point As Integer = Pairs.FindIndex(Function(p) p.Item2 = "POINT")
-            Assert.Equal("building-yes", Pairs(Point + 1).Item2)
-            Assert.InRange(CDbl(Val(Pairs(Point + 2).Item2)), 699889.0, 699891.0)
-            Assert.InRange(CDbl(Val(Pairs(Point + 3).Item2)), 5709362.0, 5709364.0)
-        End Using
+                ' Node 1, longitude -0.12 and latitude 51.5, lies in UTM zone 30N.
+                Dim Point As Integer = Pairs.FindIndex(Function(p) p.Item2 = "POINT")
+                Assert.Equal("building-yes", Pairs(Point + 1).Item2)
+                Assert.InRange(CDbl(Val(Pairs(Point + 2).Item2)), 699889.0, 699891.0)
+                Assert.InRange(CDbl(Val(Pairs(Point + 3).Item2)), 5709362.0, 5709364.0)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 
     <Fact>
