@@ -16,6 +16,7 @@ Public Class frmMain
 
         If File.Exists(txtFilename.Text) Then
 
+            ' Whether the name was picked or typed, "map.osm" and "MAP.OSM" give "map.dxf" and "MAP.dxf".
             txtDXFFilename.Text = Path.ChangeExtension(txtFilename.Text, ".dxf")
 
             ' Cleanup.
@@ -174,8 +175,6 @@ Public Class frmMain
     Private Sub ofdFile_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles ofdFile.FileOk
 
         txtFilename.Text = ofdFile.FileName
-        ' Whatever the extension, "map.osm" and "MAP.OSM" both give a DXF name ending in ".dxf".
-        txtDXFFilename.Text = Path.ChangeExtension(ofdFile.FileName, ".dxf")
         cmdProcess_Click(cmdProcess, EventArgs.Empty)
 
     End Sub
