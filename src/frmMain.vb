@@ -64,8 +64,8 @@ Public Class frmMain
             Next
 
             ' Add Node Layers
-            For Each w As KeyValuePair(Of Int64, OSMNode) In colNodes
-                For Each t As KeyValuePair(Of String, OSMTag) In w.Value.Tags
+            For Each n As KeyValuePair(Of Int64, OSMNode) In colNodes
+                For Each t As KeyValuePair(Of String, OSMTag) In n.Value.Tags
                     Select Case t.Key
                         Case "name", "capacity", "source", "voltage", "note", "maxspeed", "lanes", "layer"
                         Case Else
