@@ -103,7 +103,6 @@ Public Class frmMain
 
         For Each node As KeyValuePair(Of Int64, OSMNode) In colNodes
             Dim n As OSMNode = node.Value
-            Dim bAdded As Boolean = False
             ' A node gets one point for every selected tag, so a node with two selected tags
             ' appears on two layers.
             For Each t As KeyValuePair(Of String, OSMTag) In n.Tags
@@ -115,7 +114,6 @@ Public Class frmMain
                     pnt.Layer = New netDxf.Tables.Layer(t.Value.Key & "-" & t.Value.Value)
                     Debug.Print("Adding entity to layer " & pnt.Layer.Name)
                     newDxf.AddEntity(pnt)
-                    bAdded = True
                 End If
             Next
         Next
