@@ -109,8 +109,7 @@ Public Class frmMain
                 Dim pnt As New netDxf.Entities.Point
                 If colSelectedTypes.ContainsKey(t.Value.Key & "-" & t.Value.Value) Then
                     ConvertToUTM(node.Value.Lon, node.Value.Lat, x, y)
-                    Dim nv3f As New netDxf.Vector3f(x, y, 0)
-                    pnt.Location = nv3f
+                    pnt.Location = New netDxf.Vector3f(x, y, 0)
                     pnt.Layer = New netDxf.Tables.Layer(t.Value.Key & "-" & t.Value.Value)
                     Debug.Print("Adding entity to layer " & pnt.Layer.Name)
                     newDxf.AddEntity(pnt)
@@ -129,8 +128,7 @@ Public Class frmMain
                     For Each node In w.Nodes
                         Dim pl As New netDxf.Entities.PolylineVertex
                         ConvertToUTM(node.Value.Lon, node.Value.Lat, x, y)
-                        Dim nv2f As New netDxf.Vector2f(x, y)
-                        pl.Location = nv2f
+                        pl.Location = New netDxf.Vector2f(x, y)
                         p.Vertexes.Add(pl)
                     Next
                     If colSelectedTypes.ContainsKey(t.Value.Key & "-" & t.Value.Value) Then

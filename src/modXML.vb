@@ -8,8 +8,7 @@ Module modXML
     Public Function GetAttributeValue(ByRef Node As XmlNode, ByVal Attribute As String, ByVal DefaultValue As Object) As Object
         Try
             ' A missing attribute gives Nothing, so reading Value throws and the default is used.
-            Dim _Attribute As XmlAttribute = Node.Attributes(Attribute)
-            Return _Attribute.Value
+            Return Node.Attributes(Attribute).Value
         Catch ex As Exception
             Return DefaultValue
         End Try
