@@ -1,8 +1,6 @@
 Imports System.Xml
 Imports ProjNet.CoordinateSystems
 Imports ProjNet.CoordinateSystems.Transformations
-Imports ProjNet.Converters
-Imports ProjNet.Converters.Projection
 ''' <summary>
 ''' Built from one "node" element; Tags holds its direct "tag" children by key.
 ''' </summary>
